@@ -1,0 +1,138 @@
+''' <summary>
+''' Shared state of the program (the recording, the spectra, the filters, the HVSR settings) and the
+''' serial reading of the instrument on Form_base.SerialPort1. Every command is a 32-byte frame: the
+''' command character in byte 31, a 16-bit parameter in bytes 0 (high) and 1 (low), the rest 0.
+''' </summary>
+Module Globali
+    '*****************************************************
+    ' registrazione: Table(asse, campione), asse 0 = X, 1 = Y, 2 = Z
+    '*****************************************************
+    Public Table(,) As Single
+    Public Table_f(,) As Single
+    Public N_samples As Long
+    Public N_camp As Long
+    Public Fs As Integer = 500
+    Public ore, minuti, secondi As Integer
+    Public NO_DC As Boolean
+    Public mediax, mediay, mediaz As Double
+
+    ' acquisizione: durata_running blocchi di un secondo, buffer_ricezione_continua = 6 x Fs byte ciascuno
+    Public durata_running As Integer
+    Public buffer_ricezione_continua As Integer
+    Public dati_x(), dati_y(), dati_z() As Single
+    Public ALT As Boolean
+    ' ms che ricN attende un blocco
+    Public Timeout As Single = 3000
+
+    ' grafici
+    Public gain As Integer
+    Public graph_ampl As Single
+    Public incr_graph_temp As Integer = 1
+
+    ' spettri
+    Public Re(), Im(), X_s() As Single
+    Public Nb As Long
+    Public inverse_FFT As Boolean
+    Public N_spettro As Integer
+    Public traccia_spettro As Integer
+
+    '*****************************************************
+    ' filtri: Acoeff i termini d'ingresso, Bcoeff quelli di retroazione (Bcoeff(0) = 1, non letto)
+    '*****************************************************
+    Public Acoeff(10), Bcoeff(10) As Single
+    Public y() As Single
+    Public x(0) As Double
+    Public x_f() As Single
+    Public FIRCoef(99) As Double
+    Public no_filter As Boolean
+    Public LP_filtro_10Hz As Boolean = True
+    Public LP_filtro_50Hz As Boolean
+    Public HP_filtro_abilitato As Boolean = True
+    ' Butterworth 3 poli, Fs = 500: passa basso 10 Hz e 50 Hz, passa alto 1 Hz
+    Public ACoeff_10_500() As Single = {0.000219606212, 0.000658818637, 0.000658818637, 0.000219606212, 0, 0, 0, 0}
+    Public BCoeff_10_500() As Single = {1, -2.7488358, 2.52823114, -0.777638555, 0, 0, 0, 0}
+    Public ACoeff_50_500() As Single = {0.0180989336, 0.054296799, 0.054296799, 0.0180989336, 0, 0, 0, 0}
+    Public BCoeff_50_500() As Single = {1, -1.76004183, 1.18289328, -0.27805993, 0, 0, 0, 0}
+    Public Acoeff_H_1_500() As Single = {0.987512171, -2.96253657, 2.96253657, -0.987512171, 0, 0, 0, 0}
+    Public Bcoeff_H_1_500() As Single = {1, -2.97486734, 2.95004964, -0.975180268, 0, 0, 0, 0}
+
+    '*****************************************************
+    ' HVSR
+    '*****************************************************
+    ' campioni di una finestra (potenza di due per la FFT)
+    Public larghezza_settori_spettro As Integer = 65536
+    Public settori_per_spettro_x(,), settori_per_spettro_y(,), settori_per_spettro_z(,) As Single
+    Public N_sub_pezzi As Integer
+    Public Triang_band_cost As Boolean = True
+    Public smoothing_Triangolo_B As Integer = 100
+    Public smoothing_fattore_prop_triang As Single = 0.4
+    ' settori con transitori che l'utente puo' segnare (serie 1 a max_N_settori dei grafici nel tempo)
+    Public Const max_N_settori As Integer = 10
+    Public abil_sel_settori As Boolean
+    Public N_settore As Integer
+    Public inizio_settore(max_N_settori), fine_settore(max_N_settori) As Double
+    Private inizio_in_corso As Double = Double.NaN
+
+    '*****************************************************
+    ' invia un comando allo strumento
+    '*****************************************************
+    Public Sub invia_comando(ByVal comando As Char, ByVal parametro As Integer)
+        Dim out(31) As Byte
+        out(31) = AscW(comando)
+        out(0) = parametro \ 256
+        out(1) = parametro Mod 256
+        Form_base.SerialPort1.Write(out, 0, 32)
+    End Sub
+
+    '*****************************************************
+    ' attende n byte per Timeout ms e li restituisce come un numero, byte alto per primo; -1 se non arrivano
+    '*****************************************************
+    Public Function Read_Nbytes(ByVal Timeout As Single, ByVal n As Integer) As Integer
+        Dim inizio As Integer = Environment.TickCount
+        Dim valore As Integer
+
+        Do While Form_base.SerialPort1.BytesToRead < n
+            If Environment.TickCount - inizio > Timeout Then Return -1
+            Threading.Thread.Sleep(10)
+        Loop
+        For i As Integer = 1 To n
+            valore = valore * 256 + Form_base.SerialPort1.ReadByte()
+        Next
+        Return valore
+    End Function
+
+    '*****************************************************
+    ' riceve un blocco di buffer_ricezione_continua byte: campioni di 6 byte, X, Y, Z a 16 bit con segno
+    ' 1 = blocco in dati_x, dati_y, dati_z; 0 = nessun blocco entro Timeout ms; 2 = ALT, inviato "S"
+    '*****************************************************
+    Public Function ricN(ByRef ALT As Boolean, ByVal Timeout As Single) As Integer
+        Dim blocco(buffer_ricezione_continua - 1) As Byte
+        Dim letti, i As Integer
+        Dim inizio As Integer = Environment.TickCount
+
+        Do While letti < buffer_ricezione_continua
+            If ALT Then
+                invia_comando("S"c, 0)
+                Return 2
+            End If
+            If Environment.TickCount - inizio > Timeout Then Return 0
+            If Form_base.SerialPort1.BytesToRead > 0 Then
+                letti += Form_base.SerialPort1.Read(blocco, letti, Math.Min(Form_base.SerialPort1.BytesToRead, buffer_ricezione_continua - letti))
+            Else
+                update_progr_bar(letti)
+            End If
+        Loop
+        For i = 0 To buffer_ricezione_continua \ 6 - 1
+            dati_x(i) = campione(blocco, 6 * i)
+            dati_y(i) = campione(blocco, 6 * i + 2)
+            dati_z(i) = campione(blocco, 6 * i + 4)
+        Next
+        Return 1
+    End Function
+
+    Private Function campione(ByVal blocco() As Byte, ByVal k As Integer) As Integer
+        Dim valore As Integer = blocco(k) * 256 + blocco(k + 1)
+        If valore > 32767 Then valore -= 65536
+        Return valore
+    End Function
+End Module
