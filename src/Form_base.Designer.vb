@@ -380,15 +380,13 @@ Partial Class Form_base
         '
         'Button_spettro
         '
-        Me.Button_spettro.BackColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.Button_spettro.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Button_spettro.ForeColor = System.Drawing.Color.White
         Me.Button_spettro.Location = New System.Drawing.Point(10, 370)
         Me.Button_spettro.Name = "Button_spettro"
         Me.Button_spettro.Size = New System.Drawing.Size(266, 55)
         Me.Button_spettro.TabIndex = 11
         Me.Button_spettro.Text = "SPECTRUM"
-        Me.Button_spettro.UseVisualStyleBackColor = False
+        Me.Button_spettro.UseVisualStyleBackColor = True
         '
         'GroupBox_settori
         '

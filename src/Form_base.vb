@@ -3,5 +3,73 @@ Public Class Form_base
     Private Sub Form_base_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         leggi_init()
         setta_grafico_tempo()
+        ' nothing opens a port that the user did not choose
+        ComboBox_porta.Items.AddRange(IO.Ports.SerialPort.GetPortNames())
+        NumericUpDown_ore.Value = ore
+        NumericUpDown_minuti.Value = minuti
+        NumericUpDown_secondi.Value = secondi
+        ComboBox_Fs.SelectedItem = CStr(Fs)
+    End Sub
+    '*****************************************************
+    ' acquisizione
+    '*****************************************************
+    Private Sub Button_apri_porta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_apri_porta.Click
+        Try
+            If SerialPort1.IsOpen Then SerialPort1.Close()
+            SerialPort1.PortName = ComboBox_porta.Text
+            SerialPort1.Open()
+            ' -1: the instrument did not answer
+            Label_strumento.Text = "Battery: " & Leggi_Vbatt(0) & "   Detector: " & power_detect(0)
+        Catch ex As Exception
+            Label_strumento.Text = ex.Message
+        End Try
+    End Sub
+
+    Private Sub NumericUpDown_ore_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDown_ore.ValueChanged
+        ore = NumericUpDown_ore.Value
+    End Sub
+
+    Private Sub NumericUpDown_minuti_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDown_minuti.ValueChanged
+        minuti = NumericUpDown_minuti.Value
+    End Sub
+
+    Private Sub NumericUpDown_secondi_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDown_secondi.ValueChanged
+        secondi = NumericUpDown_secondi.Value
+    End Sub
+
+    Private Sub ComboBox_Fs_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox_Fs.SelectedIndexChanged
+        Fs = ComboBox_Fs.Text
+        Label_Ts.Text = Ts_display()
+    End Sub
+
+    Private Sub Button_salva_default_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_salva_default.Click
+        save_init()
+    End Sub
+
+    Private Sub Button_start_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_start.Click
+        If Not SerialPort1.IsOpen Then
+            MsgBox("Open the instrument's port first")
+            Exit Sub
+        End If
+        dis_menu()
+        ALT = False
+        durata_running = ore * 3600 + minuti * 60 + secondi
+        buffer_ricezione_continua = 6 * Fs
+        ' mostra_cond reads one sample more than a block holds
+        ReDim dati_x(Fs), dati_y(Fs), dati_z(Fs)
+        SerialPort1.DiscardInBuffer()
+        invia_comando("A"c, Fs)
+        mostra_cond()
+        invia_comando("S"c, 0)
+        N_camp = N_samples
+        Chart_time_x.ChartAreas(0).AxisX.Maximum = N_samples
+        Chart_time_y.ChartAreas(0).AxisX.Maximum = N_samples
+        Chart_time_z.ChartAreas(0).AxisX.Maximum = N_samples
+        abil_menu()
+    End Sub
+
+    Private Sub Button_stop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_stop.Click
+        ' ricN sees it while it waits for a block
+        ALT = True
     End Sub
 End Class

@@ -396,11 +396,9 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             Else
                 Dim passo As Double = asse.Interval
                 If passo <= 0 OrElse (a - da) / passo > 40 Then passo = (a - da) / 5
-                Dim v As Double = Math.Ceiling(da / passo) * passo
-                While v <= a + passo / 1000
-                    valori.Add(v)
-                    v += passo
-                End While
+                For k As Long = CLng(Math.Ceiling(da / passo - 0.000001)) To CLng(Math.Floor(a / passo + 0.000001))
+                    valori.Add(k * passo)
+                Next
             End If
             Dim carattere As Font = Font
             For Each v As Double In valori
