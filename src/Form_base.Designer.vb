@@ -99,6 +99,7 @@ Partial Class Form_base
         'SalvaToolStripButton
         '
         Me.SalvaToolStripButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.SalvaToolStripButton.Enabled = False
         Me.SalvaToolStripButton.Name = "SalvaToolStripButton"
         Me.SalvaToolStripButton.Size = New System.Drawing.Size(35, 22)
         Me.SalvaToolStripButton.Text = "&Save"
@@ -106,6 +107,7 @@ Partial Class Form_base
         'StampaToolStripButton
         '
         Me.StampaToolStripButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.StampaToolStripButton.Enabled = False
         Me.StampaToolStripButton.Name = "StampaToolStripButton"
         Me.StampaToolStripButton.Size = New System.Drawing.Size(36, 22)
         Me.StampaToolStripButton.Text = "&Print"

@@ -72,4 +72,39 @@ Public Class Form_base
         ' ricN sees it while it waits for a block
         ALT = True
     End Sub
+    '*****************************************************
+    ' file saf e stampa
+    '*****************************************************
+    Private Sub ApriToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApriToolStripButton.Click
+        OpenFileDialog.Filter = "saf file|*.saf"
+        OpenFileDialog.Title = "Open a saf File"
+        OpenFileDialog.FileName = ""
+        OpenFileDialog.ShowDialog()
+        apri_file(OpenFileDialog.FileName)
+    End Sub
+
+    Private Sub SalvaToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SalvaToolStripButton.Click
+        salva_file()
+    End Sub
+
+    Private Sub StampaToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StampaToolStripButton.Click
+        Try
+            PrintDocument1.Print()
+        Catch ex As Drawing.Printing.InvalidPrinterException
+            MsgBox("No printer is installed: nothing was printed")
+        End Try
+    End Sub
+
+    Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
+        ' the three time charts, one under the other
+        Dim altezza As Integer = e.MarginBounds.Height \ 3
+        Dim i As Integer = 0
+        For Each grafico In {Chart_time_x, Chart_time_y, Chart_time_z}
+            Using immagine As New Bitmap(grafico.Width, grafico.Height)
+                grafico.DrawToBitmap(immagine, New Rectangle(0, 0, grafico.Width, grafico.Height))
+                e.Graphics.DrawImage(immagine, e.MarginBounds.Left, e.MarginBounds.Top + i * altezza, e.MarginBounds.Width, altezza - 10)
+            End Using
+            i += 1
+        Next
+    End Sub
 End Class

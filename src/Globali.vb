@@ -135,4 +135,48 @@ Module Globali
         If valore > 32767 Then valore -= 65536
         Return valore
     End Function
+
+    '*****************************************************
+    ' apre un file saf scritto da salva_file: SAMP_FREQ in Fs, le righe dopo "####----" (colonne V, N,
+    ' E = righe 2, 1, 0 di Table) in Table, nella cultura in cui salva_file scrive; poi i grafici nel
+    ' tempo come in mostra_cond. Un file che non e' saf lascia la registrazione com'era.
+    '*****************************************************
+    Public Function apri_file(ByVal file As String) As Boolean
+        Dim righe() As String
+        Dim tabella(,) As Single
+        Dim frequenza, k As Integer
+
+        If file = "" Then
+            MsgBox("No file chosen: the recording is unchanged")
+            Return False
+        End If
+        Try
+            righe = IO.File.ReadAllLines(file)
+            If Not righe(0).StartsWith("SESAME ASCII data format") Then Throw New FormatException()
+            frequenza = Array.Find(righe, Function(r) r.StartsWith("SAMP_FREQ")).Split("="c)(1)
+            righe = righe.Skip(Array.FindIndex(righe, Function(r) r.StartsWith("####")) + 1).Where(Function(r) r.Trim() <> "").ToArray()
+            If righe.Length = 0 Then Throw New FormatException()
+            ReDim tabella(3, righe.Length - 1)
+            For k = 0 To righe.Length - 1
+                Dim colonne() As String = righe(k).Split(New Char() {" "c, ControlChars.Tab}, StringSplitOptions.RemoveEmptyEntries)
+                tabella(2, k) = colonne(0)
+                tabella(1, k) = colonne(1)
+                tabella(0, k) = colonne(2)
+            Next
+        Catch
+            MsgBox(file & " is not a saf file: the recording is unchanged")
+            Return False
+        End Try
+
+        Fs = frequenza
+        Table = tabella
+        N_samples = righe.Length - 1
+        N_camp = N_samples
+        setta_grafico_tempo()
+        grafico_x(gain, N_samples, Table, 1)
+        grafico_y(gain, N_samples, Table, 1)
+        grafico_z(gain, N_samples, Table, 1)
+        abil_menu()
+        Return True
+    End Function
 End Module

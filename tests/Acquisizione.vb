@@ -40,6 +40,8 @@ Public Class Acquisizione
     <Fact>
     Public Sub START_registra_la_durata_scelta_e_toglie_la_media()
         Assert.StartsWith("Battery: 757", finestra.Label_strumento.Text)
+        finestra.NumericUpDown_ore.Value = 0
+        finestra.NumericUpDown_minuti.Value = 0
         finestra.NumericUpDown_secondi.Value = 3
         finestra.ComboBox_Fs.SelectedItem = "500"
 

@@ -14,6 +14,41 @@ Public Class Avvio
         Return finestra
     End Function
 
+    Friend Shared Risposto As Boolean
+
+    ''' <summary>Answers the next dialog the program opens (file dialog or message box) as a user
+    ''' would: types nome_file, if given, into its file-name box and presses its accept button.</summary>
+    Friend Shared Sub Rispondi(ByVal principale As Form, Optional ByVal nome_file As String = Nothing)
+        Dim orologio As New Timer With {.Interval = 200}
+        Risposto = False
+        AddHandler orologio.Tick,
+            Sub()
+                For Each dialogo As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If dialogo Is principale OrElse Not dialogo.Visible Then Continue For
+                    orologio.Stop()
+                    Risposto = True
+                    If nome_file IsNot Nothing Then
+                        Cerca(Of ComboBox)(dialogo, Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = nome_file
+                    End If
+                    If dialogo.AcceptButton IsNot Nothing Then
+                        dialogo.AcceptButton.PerformClick()
+                    Else
+                        Cerca(Of Button)(dialogo, Function(b) True).PerformClick()
+                    End If
+                Next
+            End Sub
+        orologio.Start()
+    End Sub
+
+    Private Shared Function Cerca(Of T As Control)(ByVal contenitore As Control, ByVal adatto As Func(Of T, Boolean)) As T
+        For Each c As Control In contenitore.Controls
+            If TypeOf c Is T AndAlso adatto(c) Then Return c
+            Dim trovato As T = Cerca(c, adatto)
+            If trovato IsNot Nothing Then Return trovato
+        Next
+        Return Nothing
+    End Function
+
     <Fact>
     Public Sub La_finestra_principale_legge_init_e_prepara_i_grafici()
         ore = 0 : minuti = 1 : secondi = 30 : Fs = 250
