@@ -2,7 +2,8 @@ Public Class Form_Spettro
 
 
     Private Sub Form_Spettro_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-
+        ' CLEAN builds the series 1 to 32 that the Evaluate, OLD and 3D handlers index.
+        Call Button3_Click(sender, e)
 
         '-------------------------------------------------------------------------
         Chart_centrale.ChartAreas(0).Area3DStyle.Enable3D = False
@@ -290,7 +291,7 @@ Public Class Form_Spettro
         If RadioButton_y.Checked = True Then
             Chart2.Series(0).Points.Clear()
             gain = 0
-            Call auto_gain_x(gain, N_samples, Table)
+            Call auto_gain_y(gain, N_samples, Table)
 
             ' Redraws the trace using the step computed at load, with the Y row of Table.
             For n = 0 To N_samples - 1 Step incr_graph_temp
@@ -304,7 +305,7 @@ Public Class Form_Spettro
         If RadioButton_z.Checked = True Then
             Chart2.Series(0).Points.Clear()
             gain = 0
-            Call auto_gain_x(gain, N_samples, Table)
+            Call auto_gain_z(gain, N_samples, Table)
 
             For n = 0 To N_samples - 1 Step incr_graph_temp
                 Chart2.Series(0).Points.AddXY(n, Table(2, n) * graph_ampl) '--- z axes

@@ -107,4 +107,36 @@ Public Class Form_base
             i += 1
         Next
     End Sub
+    '*****************************************************
+    ' spettri e HVSR
+    '*****************************************************
+    Private Sub Button_spettro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_spettro.Click
+        Form_Spettro.Show()
+        GroupBox_ACQ.Enabled = False
+    End Sub
+
+    ' mentre abil_sel_settori, un clic su un grafico nel tempo segna l'inizio o la fine di un settore
+    Private Sub Chart_time_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Chart_time_x.MouseDown, Chart_time_y.MouseDown, Chart_time_z.MouseDown
+        If abil_sel_settori Then segna_settore(sender.ChartAreas(0).CursorX.Position)
+    End Sub
+
+    Private Sub Timer_blink_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer_blink.Tick
+        Label_x_processed.Visible = Not Label_x_processed.Visible
+        Label_y_processed.Visible = Label_x_processed.Visible
+        Label_z_processed.Visible = Label_x_processed.Visible
+    End Sub
+
+    Private Sub Button_calcola_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_calcola.Click
+        Timer_blink.Enabled = False
+        abil_sel_settori = False
+        Label_x_processed.Visible = True
+        Label_y_processed.Visible = True
+        Label_z_processed.Visible = True
+        If dividi_in_finestre() = 0 Then
+            MsgBox("No window of " & larghezza_settori_spettro & " samples is free of marked sectors: HVSR not computed")
+            GroupBox_ACQ.Enabled = True
+            Exit Sub
+        End If
+        evaluate_HVSR()
+    End Sub
 End Class

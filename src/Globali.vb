@@ -179,4 +179,63 @@ Module Globali
         abil_menu()
         Return True
     End Function
+
+    '*****************************************************
+    ' segna un settore con transitori: il primo clic e' l'inizio, il successivo la fine; il settore
+    ' finito riempie la serie N_settore dei tre grafici nel tempo
+    '*****************************************************
+    Public Sub segna_settore(ByVal posizione As Double)
+        If N_settore >= max_N_settori Then Exit Sub
+        If Double.IsNaN(inizio_in_corso) Then
+            inizio_in_corso = posizione
+            Exit Sub
+        End If
+        N_settore = N_settore + 1
+        inizio_settore(N_settore) = inizio_in_corso
+        fine_settore(N_settore) = posizione
+        inizio_in_corso = Double.NaN
+        For Each grafico In {Form_base.Chart_time_x, Form_base.Chart_time_y, Form_base.Chart_time_z}
+            With grafico.ChartAreas(0).AxisY
+                grafico.Series(N_settore).Points.AddXY(inizio_settore(N_settore), .Maximum)
+                grafico.Series(N_settore).Points.AddXY(fine_settore(N_settore), .Maximum)
+                grafico.Series(N_settore).Points.AddXY(fine_settore(N_settore), .Minimum)
+                grafico.Series(N_settore).Points.AddXY(inizio_settore(N_settore), .Minimum)
+            End With
+        Next
+    End Sub
+
+    '*****************************************************
+    ' taglia Table_f (campioni 1 a N_samples) in finestre consecutive di larghezza_settori_spettro
+    ' campioni, lascia fuori quelle che toccano un settore segnato e mette le altre (al piu' 221) in
+    ' settori_per_spettro_x, _y, _z; restituisce il loro numero, N_sub_pezzi
+    '*****************************************************
+    Public Function dividi_in_finestre() As Integer
+        Dim larghezza As Long = larghezza_settori_spettro
+        Dim finestre As Long = Math.Min(N_samples \ larghezza, 221)
+        Dim w, i, primo As Long
+        Dim k As Integer
+        Dim libera As Boolean
+
+        ReDim settori_per_spettro_x(Math.Max(finestre - 1, 0), larghezza - 1)
+        ReDim settori_per_spettro_y(Math.Max(finestre - 1, 0), larghezza - 1)
+        ReDim settori_per_spettro_z(Math.Max(finestre - 1, 0), larghezza - 1)
+        N_sub_pezzi = 0
+        For w = 0 To N_samples \ larghezza - 1
+            If N_sub_pezzi = finestre Then Exit For
+            primo = 1 + w * larghezza
+            libera = True
+            For k = 1 To N_settore
+                If Math.Min(inizio_settore(k), fine_settore(k)) <= primo + larghezza - 1 And Math.Max(inizio_settore(k), fine_settore(k)) >= primo Then libera = False
+            Next
+            If libera Then
+                For i = 0 To larghezza - 1
+                    settori_per_spettro_x(N_sub_pezzi, i) = Table_f(0, primo + i)
+                    settori_per_spettro_y(N_sub_pezzi, i) = Table_f(1, primo + i)
+                    settori_per_spettro_z(N_sub_pezzi, i) = Table_f(2, primo + i)
+                Next
+                N_sub_pezzi = N_sub_pezzi + 1
+            End If
+        Next
+        Return N_sub_pezzi
+    End Function
 End Module
