@@ -16,15 +16,15 @@ Public Class Avvio
 
     Friend Shared Risposto As Boolean
 
-    ''' <summary>Answers the next dialog the program opens (file dialog or message box) as a user
+    ''' <summary>Answers the next modal dialog the program opens (file dialog or message box) as a user
     ''' would: types nome_file, if given, into its file-name box and presses its accept button.</summary>
-    Friend Shared Sub Rispondi(ByVal principale As Form, Optional ByVal nome_file As String = Nothing)
+    Friend Shared Sub Rispondi(Optional ByVal nome_file As String = Nothing)
         Dim orologio As New Timer With {.Interval = 200}
         Risposto = False
         AddHandler orologio.Tick,
             Sub()
                 For Each dialogo As Form In Application.OpenForms.Cast(Of Form).ToList()
-                    If dialogo Is principale OrElse Not dialogo.Visible Then Continue For
+                    If Not dialogo.Modal OrElse Not dialogo.Visible Then Continue For
                     orologio.Stop()
                     Risposto = True
                     If nome_file IsNot Nothing Then

@@ -14,7 +14,7 @@ Public Class BarraStrumenti
 
     <Fact>
     Public Sub Apri_legge_il_file_in_Table_e_lo_disegna()
-        Avvio.Rispondi(finestra, esempio)
+        Avvio.Rispondi(esempio)
         finestra.ApriToolStripButton.PerformClick()
 
         Assert.Equal(250, Fs)
@@ -33,7 +33,7 @@ Public Class BarraStrumenti
         apri_file(esempio)
         finestra.DateTimePicker1.Value = New Date(2026, 3, 14, 9, 30, 0)
 
-        Avvio.Rispondi(finestra, copia)
+        Avvio.Rispondi(copia)
         finestra.SalvaToolStripButton.PerformClick()
 
         Assert.Equal(File.ReadAllLines(esempio), File.ReadAllLines(copia))
@@ -45,9 +45,9 @@ Public Class BarraStrumenti
         Dim altro As String = Path.GetTempFileName()
         File.WriteAllText(altro, "time;x;y;z" & vbLf & "0;1;2;3")
 
-        Avvio.Rispondi(finestra)
+        Avvio.Rispondi()
         Assert.False(apri_file(altro))
-        Avvio.Rispondi(finestra)
+        Avvio.Rispondi()
         Assert.False(apri_file(""))
 
         Assert.Equal(250, Fs)
@@ -59,7 +59,7 @@ Public Class BarraStrumenti
     Public Sub Stampa_senza_stampante_lo_dice_e_il_programma_prosegue()
         apri_file(esempio)
 
-        Avvio.Rispondi(finestra)
+        Avvio.Rispondi()
         finestra.StampaToolStripButton.PerformClick()
 
         Assert.True(Avvio.Risposto)
