@@ -42,7 +42,20 @@ Public Class Form_base
         Label_Ts.Text = Ts_display()
     End Sub
 
+    ' the duration and Fs that the group shows: under Mono a typed number may not have reached Value yet
+    Private Sub leggi_gruppo_ACQ()
+        ore = valore_mostrato(NumericUpDown_ore)
+        minuti = valore_mostrato(NumericUpDown_minuti)
+        secondi = valore_mostrato(NumericUpDown_secondi)
+        Fs = ComboBox_Fs.Text
+    End Sub
+
+    Private Function valore_mostrato(ByVal casella As NumericUpDown) As Decimal
+        Return Math.Min(Math.Max(CDec(Val(casella.Text)), casella.Minimum), casella.Maximum)
+    End Function
+
     Private Sub Button_salva_default_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_salva_default.Click
+        leggi_gruppo_ACQ()
         save_init()
     End Sub
 
@@ -51,6 +64,7 @@ Public Class Form_base
             MsgBox("Open the instrument's port first")
             Exit Sub
         End If
+        leggi_gruppo_ACQ()
         dis_menu()
         ALT = False
         durata_running = ore * 3600 + minuti * 60 + secondi

@@ -62,6 +62,24 @@ Public Class Acquisizione
     End Sub
 
     <Fact>
+    Public Sub START_usa_la_durata_e_la_Fs_che_il_gruppo_mostra()
+        Dim a_500_Hz As String = Path.GetTempFileName()
+        File.WriteAllText(a_500_Hz, File.ReadAllText("esempio.saf").Replace("SAMP_FREQ =              250", "SAMP_FREQ =              500"))
+        finestra.NumericUpDown_ore.Value = 0
+        finestra.NumericUpDown_minuti.Value = 0
+        finestra.NumericUpDown_secondi.Value = 3
+        finestra.ComboBox_Fs.SelectedItem = "250"
+        Avvio.Rispondi(a_500_Hz)
+        finestra.ApriToolStripButton.PerformClick()
+        ' typed into the box, not yet committed to Value
+        finestra.NumericUpDown_secondi.Controls.OfType(Of TextBox)().Single().Text = "2"
+
+        finestra.Button_start.PerformClick()
+
+        Assert.Equal({250, 500}, {Fs, N_samples})
+    End Sub
+
+    <Fact>
     Public Sub STOP_ferma_la_registrazione_senza_disegnarla()
         finestra.NumericUpDown_secondi.Value = 30
         N_samples = 123
