@@ -25,18 +25,6 @@ Public Class Form_base
         End Try
     End Sub
 
-    Private Sub NumericUpDown_ore_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDown_ore.ValueChanged
-        ore = NumericUpDown_ore.Value
-    End Sub
-
-    Private Sub NumericUpDown_minuti_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDown_minuti.ValueChanged
-        minuti = NumericUpDown_minuti.Value
-    End Sub
-
-    Private Sub NumericUpDown_secondi_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDown_secondi.ValueChanged
-        secondi = NumericUpDown_secondi.Value
-    End Sub
-
     Private Sub ComboBox_Fs_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox_Fs.SelectedIndexChanged
         Fs = ComboBox_Fs.Text
         Label_Ts.Text = Ts_display()
