@@ -120,17 +120,17 @@ Public Class Form_Spettro
 
             '----- controllo per spettro rapido
             For i = 0 To 20
-                ' Finds the smallest power of two at or above the length, then keeps the one below
+                ' Finds the smallest power of two above the length, then keeps the one below
                 ' it. For example, 3000 samples gives i = 12 (4096), so N_samples becomes 2048.
                 ' N_samples is shared, so the trace and later spectra also use the shortened
                 ' length.
-                If (2 ^ i >= N_samples) Then
+                If (2 ^ i > N_samples) Then
                     N_samples = 2 ^ (i - 1)
                     Exit For
                 End If
             Next i
-            ' Lengths above 2^20 leave the loop without a change. This cap brings them to 524288,
-            ' which is 2^19, so the length stays a power of two.
+            ' Lengths of 2^20 and above leave the loop without a change. This cap brings them to
+            ' 524288, which is 2^19, so the length stays a power of two.
             If (N_samples > 524288) Then
                 N_samples = 524288
                 msg = MsgBox("Signal too long, SDpectrum reduced to first 524288 samples", MsgBoxStyle.OkOnly)
@@ -138,8 +138,8 @@ Public Class Form_Spettro
 
             Chart_centrale.ChartAreas(0).AxisX.Maximum = Fs / 2
 
-            ' ReDim takes an upper bound, so each array has N_samples + 1 elements. That extra
-            ' element lets the shift loop read Re(i + 1) at its last index.
+            ' ReDim takes an upper bound, so each array has N_samples + 1 elements. The FFT reads
+            ' elements 1 to N_samples, so sample i goes to element i + 1.
             ReDim Re(N_samples)
             ReDim Im(N_samples)
             ReDim X_s(N_samples)
@@ -148,8 +148,8 @@ Public Class Form_Spettro
 
 
             For i = 0 To N_samples - 1
-                Re(i) = Table(traccia_spettro, i)
-                Im(i) = 0
+                Re(i + 1) = Table(traccia_spettro, i)
+                Im(i + 1) = 0
             Next
             ' Re and Im are read again after this call, so the result is taken from these same
             ' arrays.
@@ -426,7 +426,7 @@ Public Class Form_Spettro
         Chart_centrale.ChartAreas(0).Area3DStyle.IsRightAngleAxes = False
         Chart_centrale.ChartAreas(0).Area3DStyle.LightStyle = -1
         '--- pulire 3d chart
-        For i = 0 To 31
+        For i = 0 To 32
             Chart_centrale.Series(i).Points.Clear()
         Next
         '-------------------------------------------------
@@ -517,8 +517,12 @@ Public Class Form_Spettro
         Chart_HVSR.Series.Clear()
 
 
-        ' Resets the spectrum counter so the next evaluation starts again at series 1.
+        ' Resets the spectrum counter and empties the spectrum series, so the next evaluation
+        ' starts again at series 1 on a clear chart.
         N_spettro = 0
+        For i As Integer = 1 To 32
+            Chart_centrale.Series(i).Points.Clear()
+        Next
 
         '--- calcola spettro 
 
@@ -534,7 +538,7 @@ Public Class Form_Spettro
 
         Dim i As Integer
         For i = 0 To 20
-            If (2 ^ i >= N_samples) Then
+            If (2 ^ i > N_samples) Then
                 N_samples = 2 ^ (i - 1)
                 Exit For
             End If

@@ -42,7 +42,6 @@ Module Globali
     Public Acoeff(10), Bcoeff(10) As Single
     Public y() As Single
     Public x(0) As Double
-    Public x_f() As Single
     Public FIRCoef(99) As Double
     Public no_filter As Boolean
     Public LP_filtro_10Hz As Boolean = True

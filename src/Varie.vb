@@ -698,7 +698,8 @@ no_file:
         '---------------------------------------------------------------------
         Form_base.SaveFileDialog.Filter = "saf file|*.saf"
         Form_base.SaveFileDialog.Title = "Save a saf File"
-        Form_base.SaveFileDialog.ShowDialog()
+        ' Cancel leaves the file of a previous save as it is.
+        If Form_base.SaveFileDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
 
 
         ' If the file name is not an empty string save a new file
@@ -711,41 +712,44 @@ no_file:
 
             i = 1
             FileOpen(i, file, OpenMode.Output)
-            ' The first line identifies the format to SESAME readers and must stay unchanged.
-            Print(1, "SESAME ASCII data format (saf) v. 1    (this line must not be modified) " & vbCr)
+            Try
+                ' The first line identifies the format to SESAME readers and must stay unchanged.
+                Print(1, "SESAME ASCII data format (saf) v. 1    (this line must not be modified) " & vbCr)
 
-            Print(1, "SAMP_FREQ =", Fs & vbCr)
-            Print(1, "NDAT =", N_camp & vbCr)
-            Print(1, "START_TIME =", anno, mese, giorno, ora, minuti & vbCr)
-            Print(1, "CLIPPING SAMPLES = 0000000000 0000000000 0000000000" & vbCr)
-            Print(1, "SENSOR_TYPE = seismometer" & vbCr)
-            Print(1, "RESPFILE =" & vbCr)
-            Print(1, "#The above response file is correlated only to the Z-channel" & vbCr)
-            Print(1, "#The response file for the NS-channel is the following:" & vbCr)
-            Print(1, "#" & vbCr)
-            Print(1, "#The response file for the EW-channel is the following:" & vbCr)
-            Print(1, "#" & vbCr)
-            Print(1, "ACQ_SYSTEM = --" & vbCr)
-            Print(1, "#SURVEY_NAME = --" & vbCr)
-            Print(1, "STA_CODE =" & vbCr)
-            Print(1, "STA_COORD_TYPE = 0" & vbCr)
-            Print(1, "STA_X = 0" & vbCr)
-            Print(1, "STA_Y = 0" & vbCr)
-            Print(1, "STA_Z = 0" & vbCr)
-            Print(1, "NORTH_ROT = 0" & vbCr)
-            Print(1, "units = Counts" & vbCr)
-            Print(1, "CH0_ID = V" & vbCr)
-            Print(1, "CH1_ID = N" & vbCr)
-            Print(1, "CH2_ID = E" & vbCr)
-            Print(1, "####--------------------------------" & vbCr)
-            For a = 0 To N_camp
-                ' Column order matches the channel IDs above. Table row 2 is written as V, row 1
-                ' as N and row 0 as E. Print adds no line break, so each record ends with the CR
-                ' appended here.
-                Print(1, Table(2, a), Table(1, a), Table(0, a) & vbCr)
-            Next
+                Print(1, "SAMP_FREQ =", Fs & vbCr)
+                Print(1, "NDAT =", N_camp & vbCr)
+                Print(1, "START_TIME =", anno, mese, giorno, ora, minuti & vbCr)
+                Print(1, "CLIPPING SAMPLES = 0000000000 0000000000 0000000000" & vbCr)
+                Print(1, "SENSOR_TYPE = seismometer" & vbCr)
+                Print(1, "RESPFILE =" & vbCr)
+                Print(1, "#The above response file is correlated only to the Z-channel" & vbCr)
+                Print(1, "#The response file for the NS-channel is the following:" & vbCr)
+                Print(1, "#" & vbCr)
+                Print(1, "#The response file for the EW-channel is the following:" & vbCr)
+                Print(1, "#" & vbCr)
+                Print(1, "ACQ_SYSTEM = --" & vbCr)
+                Print(1, "#SURVEY_NAME = --" & vbCr)
+                Print(1, "STA_CODE =" & vbCr)
+                Print(1, "STA_COORD_TYPE = 0" & vbCr)
+                Print(1, "STA_X = 0" & vbCr)
+                Print(1, "STA_Y = 0" & vbCr)
+                Print(1, "STA_Z = 0" & vbCr)
+                Print(1, "NORTH_ROT = 0" & vbCr)
+                Print(1, "units = Counts" & vbCr)
+                Print(1, "CH0_ID = V" & vbCr)
+                Print(1, "CH1_ID = N" & vbCr)
+                Print(1, "CH2_ID = E" & vbCr)
+                Print(1, "####--------------------------------" & vbCr)
+                For a = 0 To N_camp
+                    ' Column order matches the channel IDs above. Table row 2 is written as V, row 1
+                    ' as N and row 0 as E. Print adds no line break, so each record ends with the CR
+                    ' appended here.
+                    Print(1, Table(2, a), Table(1, a), Table(0, a) & vbCr)
+                Next
 
-            FileClose(1)
+            Finally
+                FileClose(1)
+            End Try
 
         End If
 
@@ -763,15 +767,15 @@ no_file:
             a = MsgBox("Signal too long, Spectrum reduced to first 524288 samples")
 
         End If
-        ' ReDim discards earlier contents. Element N_camp starts at 0 and is part of the 1..N_camp
-        ' range the FFT reads.
+        ' ReDim discards earlier contents. The FFT reads elements 1..N_camp, so sample i goes to
+        ' element i + 1.
         ReDim Re(N_camp)
         ReDim Im(N_camp)
 
         For i = 0 To N_camp - 1
 
-            Re(i) = xin(i)
-            Im(i) = 0
+            Re(i + 1) = xin(i)
+            Im(i + 1) = 0
 
         Next
 
@@ -794,7 +798,7 @@ no_file:
         Dim y(3, N_samples) As Single
 
         a = traccia
-        y = x
+        y = x.Clone()
 
         y(a, 0) = 0
 
@@ -826,14 +830,14 @@ no_file:
                         y(a, i) = -numeratore + denominatore
 
                     Case 3
-                        numeratore = Bcoeff(1) * y(a, i - 1) + Bcoeff(2) * y(a, i - 2) + Bcoeff(3) * y(a, i - 3) + Bcoeff(4) * x_f(i - 4)
+                        numeratore = Bcoeff(1) * y(a, i - 1) + Bcoeff(2) * y(a, i - 2) + Bcoeff(3) * y(a, i - 3) + Bcoeff(4) * y(a, i - 4)
 
                         denominatore = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1) + Acoeff(2) * x(a, i - 2) _
                                        + Acoeff(3) * x(a, i - 3) + Acoeff(4) * x(a, i - 4)
                         y(a, i) = -numeratore + denominatore
                     Case 4
                         numeratore = Bcoeff(1) * y(a, i - 1) + Bcoeff(2) * y(a, i - 2) + Bcoeff(3) * y(a, i - 3) _
-                                     + Bcoeff(4) * x_f(i - 4) + Bcoeff(5) * x_f(i - 5)
+                                     + Bcoeff(4) * y(a, i - 4) + Bcoeff(5) * y(a, i - 5)
 
                         denominatore = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1) + Acoeff(2) * x(a, i - 2) _
                                        + Acoeff(3) * x(a, i - 3) + Acoeff(4) * x(a, i - 4) + Acoeff(5) * x(a, i - 5)
@@ -1066,6 +1070,7 @@ no_file:
 
     Public Function windowing(ByVal traccia As Integer, ByVal a(,) As Double) As Double(,)
         Dim i, k As Long
+        k = traccia
         For i = 1 To N_samples
             a(k, i) = 2 * a(k, i)
         Next
@@ -1175,6 +1180,11 @@ no_file:
                 ' triangCoefs holds N_samples+1 entries, so the growing width must stay within
                 ' N_samples.
                 dim_triang = fattore_prop_triang * i
+                ' A width that rounds to zero has no neighbours to average: the bin stays as it is.
+                If dim_triang = 0 Then
+                    y(i) = x(i)
+                    Continue For
+                End If
                 For k_triang = 1 To Int(dim_triang / 2) + 1
                     triangCoefs(k_triang) = bandWidth * (2 * k_triang / dim_triang)
                 Next
@@ -1187,7 +1197,7 @@ no_file:
 
                 For n = 0 To dim_triang
 
-                    If i + dim_triang / 2 - n >= 0 Then
+                    If i + dim_triang / 2 - n >= 0 And i + dim_triang / 2 - n <= N_samples - 1 Then
                         y(i) = y(i) + x(i + dim_triang / 2 - n) * triangCoefs(n)
                     End If
 

@@ -48,10 +48,9 @@ Public Class form_HVSR
         RadioButton_cost.Checked = False
         RadioButton_prop.Checked = False
         CheckBox_HP.Checked = True
-        NumericUpDown_banda.Value = 40
+        NumericUpDown_banda.Value = 100
         smoothing_fattore_prop_triang = 0.4
-        ' This assignment runs after the ValueChanged handler has already stored 40, so
-        ' smoothing_Triangolo_B ends at 100 while the control shows 40.
+        ' The same width that the control shows, whether or not its ValueChanged handler ran.
         smoothing_Triangolo_B = 100
     End Sub
 
@@ -108,11 +107,11 @@ Public Class form_HVSR
     Private Sub RadioButton_prop_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton_prop.CheckedChanged
 
         If RadioButton_prop.Checked = True Then
-            ' Both smoothing buttons write the same flag, so Proportional stores the opposite of
-            ' Constant.
+            ' Both smoothing buttons write the same flag. Unchecked, Proportional stores what
+            ' Constant shows, so Default, which unchecks both, keeps proportional smoothing.
             Triang_band_cost = False
         Else
-            Triang_band_cost = True
+            Triang_band_cost = RadioButton_cost.Checked
         End If
     End Sub
 

@@ -17,8 +17,9 @@ Public Class Avvio
     Friend Shared Risposto As Boolean
 
     ''' <summary>Answers the next modal dialog the program opens (file dialog or message box) as a user
-    ''' would: types nome_file, if given, into its file-name box and presses its accept button.</summary>
-    Friend Shared Sub Rispondi(Optional ByVal nome_file As String = Nothing)
+    ''' would: types nome_file, if given, into its file-name box and presses its accept button, or its
+    ''' cancel button if annulla.</summary>
+    Friend Shared Sub Rispondi(Optional ByVal nome_file As String = Nothing, Optional ByVal annulla As Boolean = False)
         Dim orologio As New Timer With {.Interval = 200}
         Risposto = False
         AddHandler orologio.Tick,
@@ -30,7 +31,9 @@ Public Class Avvio
                     If nome_file IsNot Nothing Then
                         Cerca(Of ComboBox)(dialogo, Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = nome_file
                     End If
-                    If dialogo.AcceptButton IsNot Nothing Then
+                    If annulla Then
+                        dialogo.CancelButton.PerformClick()
+                    ElseIf dialogo.AcceptButton IsNot Nothing Then
                         dialogo.AcceptButton.PerformClick()
                     Else
                         Cerca(Of Button)(dialogo, Function(b) True).PerformClick()

@@ -40,6 +40,21 @@ Public Class BarraStrumenti
     End Sub
 
     <Fact>
+    Public Sub Annulla_il_salvataggio_lascia_il_file_salvato_prima()
+        Dim copia As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".saf")
+        apri_file(esempio)
+        Avvio.Rispondi(copia)
+        finestra.SalvaToolStripButton.PerformClick()
+        File.WriteAllText(copia, "kept")
+
+        Avvio.Rispondi(annulla:=True)
+        finestra.SalvaToolStripButton.PerformClick()
+
+        Assert.True(Avvio.Risposto)
+        Assert.Equal("kept", File.ReadAllText(copia))
+    End Sub
+
+    <Fact>
     Public Sub Un_file_che_non_e_saf_lascia_la_registrazione_e_lo_dice()
         apri_file(esempio)
         Dim altro As String = Path.GetTempFileName()

@@ -46,6 +46,49 @@ Public Class Spettri
     End Sub
 
     <Fact>
+    Public Sub Evaluate_dopo_HVSR_ridisegna_lo_stesso_spettro_su_un_grafico_pulito()
+        Registrazione(4096, Function(asse, i) If(asse = 0, Seno(1000, 12.5, i), 0))
+        Dim spettro As Form_Spettro = Nuovo_spettro()
+
+        spettro.Button_evaluate.PerformClick()
+        spettro.Button_HVSR.PerformClick()
+        spettro.Button_evaluate.PerformClick()
+
+        Assert.Equal(4096, N_samples)
+        Assert.Equal(4096 / 2 - 1, spettro.Chart_centrale.Series(1).Points.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Lo_smoothing_proporzionale_lascia_i_primi_bin_e_non_legge_oltre_N_samples()
+        Triang_band_cost = False
+        ' the same 100 bins, followed by other data in the caller's array
+        Dim spettro(200), con_altro(200) As Single
+        For i As Integer = 0 To 200
+            spettro(i) = If(i < 100, 1, 0)
+            con_altro(i) = If(i < 100, 1, 1000)
+        Next
+
+        Dim liscio() As Single = smoothing(100, spettro)
+
+        Assert.DoesNotContain(liscio, Function(v) Single.IsNaN(v))
+        Assert.Equal(liscio, smoothing(100, con_altro))
+        Triang_band_cost = True
+    End Sub
+
+    <Fact>
+    Public Sub Default_mostra_e_usa_la_stessa_banda_e_tiene_lo_smoothing_proporzionale()
+        Dim impostazioni As form_HVSR = Quasano.My.MyProject.Forms.form_HVSR
+        impostazioni.Show()
+        impostazioni.RadioButton_prop.Checked = True
+
+        impostazioni.Button_default.PerformClick()
+
+        Assert.Equal(impostazioni.NumericUpDown_banda.Value, smoothing_Triangolo_B)
+        Assert.False(Triang_band_cost)
+        impostazioni.RadioButton_cost.Checked = True
+    End Sub
+
+    <Fact>
     Public Sub I_tasti_Y_e_Z_ridisegnano_la_traccia_con_il_suo_guadagno()
         Registrazione(4000, Function(asse, i) Seno(If(asse = 0, 10, 5000), 3, i))
         Dim spettro As Form_Spettro = Nuovo_spettro()
