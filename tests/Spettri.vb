@@ -43,14 +43,8 @@ Public Class Spettri
 
         Dim picco = spettro.Chart_centrale.Series(1).Points.OrderByDescending(Function(p) p.YValues(0)).First()
         Assert.InRange(picco.XValue, 12.5 - Fs / N_samples, 12.5 + Fs / N_samples)
-    End Sub
 
-    <Fact>
-    Public Sub Evaluate_dopo_HVSR_ridisegna_lo_stesso_spettro_su_un_grafico_pulito()
-        Registrazione(4096, Function(asse, i) If(asse = 0, Seno(1000, 12.5, i), 0))
-        Dim spettro As Form_Spettro = Nuovo_spettro()
-
-        spettro.Button_evaluate.PerformClick()
+        ' again after HVSR: the same length, drawn on a clear series 1
         spettro.Button_HVSR.PerformClick()
         spettro.Button_evaluate.PerformClick()
 
