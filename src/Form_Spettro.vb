@@ -3,7 +3,7 @@ Public Class Form_Spettro
 
     Private Sub Form_Spettro_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' CLEAN builds the series 1 to 32 that the Evaluate, OLD and 3D handlers index.
-        Call Button3_Click(sender, e)
+        Call Button_clean_Click(sender, e)
 
         '-------------------------------------------------------------------------
         Chart_centrale.ChartAreas(0).Area3DStyle.Enable3D = False
@@ -77,7 +77,7 @@ Public Class Form_Spettro
         Next
         Call setta_grafici_HVSR()
     End Sub
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_evaluate.Click
+    Private Sub Button_evaluate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_evaluate.Click
         '---------------------------------
         Dim i As Long
         Dim Re_max, Re_min As Single
@@ -215,7 +215,7 @@ Public Class Form_Spettro
         ' next show. It also re-enables the acquisition group on Form_base.
         Me.Hide()
     End Sub
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_clean.Click
+    Private Sub Button_clean_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_clean.Click
         '---------------------------------------------------------------------------------
         Dim i As Integer
         '---------------------------------------
@@ -270,7 +270,7 @@ Public Class Form_Spettro
         Call setta_grafici_HVSR()
     End Sub
 
-    Private Sub Chart1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Chart_centrale.MouseDown
+    Private Sub Chart_centrale_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Chart_centrale.MouseDown
         ' Legge il cursore ascissa sul chart 
         Dim x As Single
 
@@ -325,7 +325,7 @@ Public Class Form_Spettro
         End If
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_old.Click
+    Private Sub Button_old_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_old.Click
         '---------------------------------------------------------------------------
         Dim i As Integer
         Dim Re_max, Re_min As Single
@@ -405,7 +405,7 @@ Public Class Form_Spettro
         End If
     End Sub
 
-    Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_3D.Click
+    Private Sub Button_3D_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_3D.Click
         Dim X_s_max, X_s_min As Single
         Dim i, j As Integer
 
@@ -566,7 +566,7 @@ Public Class Form_Spettro
 
     End Sub
 
-    Private Sub Chart_HVSR_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Chart_HVSR.Click
+    Private Sub Chart_HVSR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Chart_HVSR.Click
 
     End Sub
 

@@ -5,7 +5,7 @@ Public Class form_HVSR
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button_start_selection.Click
+    Private Sub Button_start_selection_Click(sender As Object, e As EventArgs) Handles Button_start_selection.Click
         Form_base.GroupBox_ACQ.Enabled = False
         Form_base.GroupBox_settori.Enabled = True
         Form_base.GroupBox_settori.Visible = True
@@ -38,7 +38,7 @@ Public Class form_HVSR
 
     End Sub
 
-    Private Sub Button3_Click_1(sender As Object, e As EventArgs) Handles Button_default.Click
+    Private Sub Button_default_Click(sender As Object, e As EventArgs) Handles Button_default.Click
         smoothing_fattore_prop_triang = 0.4
         LP_filtro_50Hz = False
         LP_filtro_10Hz = True
