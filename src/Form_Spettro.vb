@@ -81,7 +81,6 @@ Public Class Form_Spettro
         '---------------------------------
         Dim i As Long
         Dim Re_max, Re_min As Single
-        Dim msg As Microsoft.VisualBasic.MsgBoxResult
 
         Me.Cursor = Cursors.Hand
 
@@ -97,7 +96,7 @@ Public Class Form_Spettro
         ' Series 0 is the white placeholder and spectra use series 1 to 32, so a 33rd spectrum is
         ' refused until CLEAN resets the counter. The counter still grows on each refused press.
         If (N_spettro > 32) Then
-            msg = MsgBox("Clear Chart to Proceed", MsgBoxStyle.YesNo)
+            MsgBox("Clear Chart to Proceed", MsgBoxStyle.YesNo)
         Else
 
             Label_msg.Visible = True
@@ -133,7 +132,7 @@ Public Class Form_Spettro
             ' 524288, which is 2^19, so the length stays a power of two.
             If (N_samples > 524288) Then
                 N_samples = 524288
-                msg = MsgBox("Signal too long, SDpectrum reduced to first 524288 samples", MsgBoxStyle.OkOnly)
+                MsgBox("Signal too long, SDpectrum reduced to first 524288 samples", MsgBoxStyle.OkOnly)
             End If
 
             Chart_centrale.ChartAreas(0).AxisX.Maximum = Fs / 2
@@ -329,7 +328,6 @@ Public Class Form_Spettro
         '---------------------------------------------------------------------------
         Dim i As Integer
         Dim Re_max, Re_min As Single
-        Dim msg As Microsoft.VisualBasic.MsgBoxResult
         ''---------------------------------------
         If (N_samples > 16384) Then N_samples = 16384  '-- limitare i campioni
 
@@ -337,7 +335,7 @@ Public Class Form_Spettro
 
         N_spettro = N_spettro + 1
         If (N_spettro > 32) Then
-            msg = MsgBox("Clear Chart to Proceed", MsgBoxStyle.YesNo)
+            MsgBox("Clear Chart to Proceed", MsgBoxStyle.YesNo)
         Else
             Label_msg.Visible = True
             Label_msg.Text = "WAIT..."

@@ -442,7 +442,6 @@ no_file:
         Dim ur_p2s As Single
         Dim ui_p As Single
         Dim ur_p_new, ui_p_new As Single
-        Dim richieste_iniziali As Long
         Dim j_Nb As Long
 
 
@@ -467,12 +466,11 @@ no_file:
             Next
         End If
         le2 = Nb / 2
-        richieste_iniziali = Nb - 1
         j = 1
         ' Bit-reversal reordering. j tracks the bit-reversed partner of i, and the swap happens
         ' only when i < j, so each pair is exchanged once. Example: with Nb = 8, positions 2 and 5
         ' are swapped (0-based 1 and 4, binary 001 and 100).
-        For i = 1 To richieste_iniziali
+        For i = 1 To Nb - 1
             If (i < j) Then
 
                 ui = Re(j)
@@ -688,7 +686,7 @@ no_file:
         ' Writes the recording as a SESAME ASCII file. The start time comes from DateTimePicker1,
         ' not from the system clock. The local minuti hides the module-level minuti, so this sub
         ' does not change the saved default.
-        Dim i, anno, mese, giorno, ora, minuti As Integer
+        Dim anno, mese, giorno, ora, minuti As Integer
 
         anno = Form_base.DateTimePicker1.Value.Year
         mese = Form_base.DateTimePicker1.Value.Month
@@ -710,8 +708,7 @@ no_file:
             Dim file As String = Form_base.SaveFileDialog.FileName
             Dim a As Long
 
-            i = 1
-            FileOpen(i, file, OpenMode.Output)
+            FileOpen(1, file, OpenMode.Output)
             Try
                 ' The first line identifies the format to SESAME readers and must stay unchanged.
                 Print(1, "SESAME ASCII data format (saf) v. 1    (this line must not be modified) " & vbCr)
@@ -760,11 +757,10 @@ no_file:
         ' module flag inverse_FFT. Input longer than 524288 samples is truncated with a message.
         Dim i As Long
         Dim k As Double
-        Dim a As MsgBoxResult
 
         If N_camp > 512 * 1024 Then
             N_camp = 512 * 1024
-            a = MsgBox("Signal too long, Spectrum reduced to first 524288 samples")
+            MsgBox("Signal too long, Spectrum reduced to first 524288 samples")
 
         End If
         ' ReDim discards earlier contents. The FFT reads elements 1..N_camp, so sample i goes to
@@ -1124,11 +1120,10 @@ no_file:
     Public Function smoothing(ByVal N_samples As Long, ByVal x() As Single) As Single()
         ' Triangular smoothing of a spectrum. When Triang_band_cost is True, the width is fixed at
         ' smoothing_Triangolo_B forced to odd. Example: 10 or 11 both give 11. Otherwise the width
-        ' grows with the index (fattore_prop_triang * i). Example: a factor of 0.1 gives width 10
-        ' at i = 100.
+        ' grows with the index (smoothing_fattore_prop_triang * i). Example: a factor of 0.1 gives
+        ' width 10 at i = 100.
         Dim i As Long
         Dim k_triang, n, dim_triang, half_triang As Integer
-        Dim fattore_prop_triang As Single
         '********************************************
         ' Finestratura triangolare
         '**************************************************************
@@ -1174,12 +1169,11 @@ no_file:
         Else
 
 
-            fattore_prop_triang = smoothing_fattore_prop_triang
             For i = 0 To N_samples - 1
 
                 ' triangCoefs holds N_samples+1 entries, so the growing width must stay within
                 ' N_samples.
-                dim_triang = fattore_prop_triang * i
+                dim_triang = smoothing_fattore_prop_triang * i
                 ' A width that rounds to zero has no neighbours to average: the bin stays as it is.
                 If dim_triang = 0 Then
                     y(i) = x(i)
@@ -1485,12 +1479,11 @@ no_file:
         ' the per-sector curves are averaged.
         Dim i As Long
         Dim j As Long
-        Dim risposta As MsgBoxResult
 
         ' N_samples = 0 means no recording has been loaded or acquired.
         If N_samples = 0 Then
 
-            risposta = MsgBox("No File !")
+            MsgBox("No File !")
 
             Exit Sub
         End If

@@ -65,7 +65,7 @@ Public Class form_HVSR
         If HP_filtro_abilitato Then CheckBox_HP.Checked = True
         ' smoothing_Triangolo_B must lie within 0 to 500, the control's range, or assigning Value
         ' throws.
-        NumericUpDown_banda.Value = CDec(smoothing_Triangolo_B)
+        NumericUpDown_banda.Value = smoothing_Triangolo_B
     End Sub
 
     Private Sub CheckBox_HP_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox_HP.CheckedChanged
