@@ -790,7 +790,7 @@ no_file:
     '***************************************************
     Public Function filter_old(ByVal traccia As Integer, ByVal N_samples As Long, ByVal x(,) As Single) As Single(,)
         Dim i, a As Long
-        Dim numeratore, denominatore As Double
+        Dim retroazione, ingresso As Double
         Dim y(3, N_samples) As Single
 
         a = traccia
@@ -804,93 +804,93 @@ no_file:
 
                 Select Case (i - 1)
                     Case 0
-                        numeratore = Bcoeff(1) * y(a, i - 1)
+                        retroazione = Bcoeff(1) * y(a, i - 1)
 
-                        denominatore = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1)
+                        ingresso = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1)
 
-                        y(a, i) = -numeratore + denominatore
+                        y(a, i) = -retroazione + ingresso
 
                     Case 1
 
-                        numeratore = Bcoeff(1) * y(a, i - 1) + Bcoeff(2) * y(a, i - 2)
+                        retroazione = Bcoeff(1) * y(a, i - 1) + Bcoeff(2) * y(a, i - 2)
 
-                        denominatore = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1) + Acoeff(2) * x(a, i - 2)
+                        ingresso = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1) + Acoeff(2) * x(a, i - 2)
 
-                        y(a, i) = -numeratore + denominatore
+                        y(a, i) = -retroazione + ingresso
                     Case 2
-                        numeratore = Bcoeff(1) * y(a, i - 1) + Bcoeff(2) * y(a, i - 2) + Bcoeff(3) * y(a, i - 3)
+                        retroazione = Bcoeff(1) * y(a, i - 1) + Bcoeff(2) * y(a, i - 2) + Bcoeff(3) * y(a, i - 3)
 
-                        denominatore = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1) + Acoeff(2) * x(a, i - 2) _
+                        ingresso = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1) + Acoeff(2) * x(a, i - 2) _
                                        + Acoeff(3) * x(a, i - 3)
 
-                        y(a, i) = -numeratore + denominatore
+                        y(a, i) = -retroazione + ingresso
 
                     Case 3
-                        numeratore = Bcoeff(1) * y(a, i - 1) + Bcoeff(2) * y(a, i - 2) + Bcoeff(3) * y(a, i - 3) + Bcoeff(4) * y(a, i - 4)
+                        retroazione = Bcoeff(1) * y(a, i - 1) + Bcoeff(2) * y(a, i - 2) + Bcoeff(3) * y(a, i - 3) + Bcoeff(4) * y(a, i - 4)
 
-                        denominatore = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1) + Acoeff(2) * x(a, i - 2) _
+                        ingresso = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1) + Acoeff(2) * x(a, i - 2) _
                                        + Acoeff(3) * x(a, i - 3) + Acoeff(4) * x(a, i - 4)
-                        y(a, i) = -numeratore + denominatore
+                        y(a, i) = -retroazione + ingresso
                     Case 4
-                        numeratore = Bcoeff(1) * y(a, i - 1) + Bcoeff(2) * y(a, i - 2) + Bcoeff(3) * y(a, i - 3) _
+                        retroazione = Bcoeff(1) * y(a, i - 1) + Bcoeff(2) * y(a, i - 2) + Bcoeff(3) * y(a, i - 3) _
                                      + Bcoeff(4) * y(a, i - 4) + Bcoeff(5) * y(a, i - 5)
 
-                        denominatore = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1) + Acoeff(2) * x(a, i - 2) _
+                        ingresso = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1) + Acoeff(2) * x(a, i - 2) _
                                        + Acoeff(3) * x(a, i - 3) + Acoeff(4) * x(a, i - 4) + Acoeff(5) * x(a, i - 5)
-                        y(a, i) = -numeratore + denominatore
+                        y(a, i) = -retroazione + ingresso
                     Case 5
-                        numeratore = Bcoeff(1) * y(a, i - 1) + Bcoeff(2) * y(a, i - 2) + Bcoeff(3) * y(a, i - 3) _
+                        retroazione = Bcoeff(1) * y(a, i - 1) + Bcoeff(2) * y(a, i - 2) + Bcoeff(3) * y(a, i - 3) _
                                      + Bcoeff(4) * y(a, i - 4) + Bcoeff(5) * y(a, i - 5) + Bcoeff(6) * y(a, i - 6)
 
-                        denominatore = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1) + Acoeff(2) * x(a, i - 2) _
+                        ingresso = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1) + Acoeff(2) * x(a, i - 2) _
                                        + Acoeff(3) * x(a, i - 3) + Acoeff(4) * x(a, i - 4) + Acoeff(5) * x(a, i - 5) + Acoeff(6) * x(a, i - 6)
-                        y(a, i) = -numeratore + denominatore
+                        y(a, i) = -retroazione + ingresso
 
                     Case 6
 
 
-                        numeratore = Bcoeff(1) * y(a, i - 1) + Bcoeff(2) * y(a, i - 2) + Bcoeff(3) * y(a, i - 3) + _
+                        retroazione = Bcoeff(1) * y(a, i - 1) + Bcoeff(2) * y(a, i - 2) + Bcoeff(3) * y(a, i - 3) + _
                                      Bcoeff(4) * y(a, i - 4) + Bcoeff(5) * y(a, i - 5) + Bcoeff(6) * y(a, i - 6) + Bcoeff(7) * y(a, i - 7)
 
-                        denominatore = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1) + Acoeff(2) * x(a, i - 2) _
+                        ingresso = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1) + Acoeff(2) * x(a, i - 2) _
                                        + Acoeff(3) * x(a, i - 3) + Acoeff(4) * x(a, i - 4) + Acoeff(5) * x(a, i - 5) + Acoeff(6) * x(a, i - 6) _
                                        + Acoeff(7) * x(a, i - 7)
-                        y(a, i) = -numeratore + denominatore
+                        y(a, i) = -retroazione + ingresso
                     Case 7
 
-                        numeratore = Bcoeff(1) * y(a, i - 1) + Bcoeff(2) * y(a, i - 2) + Bcoeff(3) * y(a, i - 3) + _
+                        retroazione = Bcoeff(1) * y(a, i - 1) + Bcoeff(2) * y(a, i - 2) + Bcoeff(3) * y(a, i - 3) + _
                             Bcoeff(4) * y(a, i - 4) + Bcoeff(5) * y(a, i - 5) + Bcoeff(6) * y(a, i - 6) + Bcoeff(7) * y(a, i - 7) + Bcoeff(8) * y(a, i - 8)
 
-                        denominatore = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1) + Acoeff(2) * x(a, i - 2) _
+                        ingresso = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1) + Acoeff(2) * x(a, i - 2) _
                                        + Acoeff(3) * x(a, i - 3) + Acoeff(4) * x(a, i - 4) + Acoeff(5) * x(a, i - 5) + Acoeff(6) * x(a, i - 6) _
                                        + Acoeff(7) * x(a, i - 7) + Acoeff(8) * x(a, i - 8)
 
-                        y(a, i) = -numeratore + denominatore
+                        y(a, i) = -retroazione + ingresso
 
                     Case 8
 
-                        numeratore = Bcoeff(1) * y(a, i - 1) + Bcoeff(2) * y(a, i - 2) + Bcoeff(3) * y(a, i - 3) + _
+                        retroazione = Bcoeff(1) * y(a, i - 1) + Bcoeff(2) * y(a, i - 2) + Bcoeff(3) * y(a, i - 3) + _
                             Bcoeff(4) * y(a, i - 4) + Bcoeff(5) * y(a, i - 5) + Bcoeff(6) * y(a, i - 6) + Bcoeff(7) * y(a, i - 7) + Bcoeff(8) * y(a, i - 8) _
                             + Bcoeff(9) * y(a, i - 9)
 
-                        denominatore = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1) + Acoeff(2) * x(a, i - 2) _
+                        ingresso = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1) + Acoeff(2) * x(a, i - 2) _
                                        + Acoeff(3) * x(a, i - 3) + Acoeff(4) * x(a, i - 4) + Acoeff(5) * x(a, i - 5) + Acoeff(6) * x(a, i - 6) _
                                        + Acoeff(7) * x(a, i - 7) + Acoeff(8) * x(a, i - 8) + Acoeff(9) * x(a, i - 9)
-                        y(a, i) = -numeratore + denominatore
+                        y(a, i) = -retroazione + ingresso
 
 
                     Case Else
 
-                        numeratore = Bcoeff(1) * y(a, i - 1) + Bcoeff(2) * y(a, i - 2) + Bcoeff(3) * y(a, i - 3) + _
+                        retroazione = Bcoeff(1) * y(a, i - 1) + Bcoeff(2) * y(a, i - 2) + Bcoeff(3) * y(a, i - 3) + _
                             Bcoeff(4) * y(a, i - 4) + Bcoeff(5) * y(a, i - 5) + Bcoeff(6) * y(a, i - 6) + Bcoeff(7) * y(a, i - 7) + Bcoeff(8) * y(a, i - 8) _
                             + Bcoeff(9) * y(a, i - 9) + Bcoeff(10) * y(a, i - 10)
 
-                        denominatore = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1) + Acoeff(2) * x(a, i - 2) _
+                        ingresso = Acoeff(0) * x(a, i) + Acoeff(1) * x(a, i - 1) + Acoeff(2) * x(a, i - 2) _
                                        + Acoeff(3) * x(a, i - 3) + Acoeff(4) * x(a, i - 4) + Acoeff(5) * x(a, i - 5) + Acoeff(6) * x(a, i - 6) _
                                        + Acoeff(7) * x(a, i - 7) + Acoeff(8) * x(a, i - 8) + Acoeff(9) * x(a, i - 9) + Acoeff(10) * x(a, i - 10)
 
 
-                        y(a, i) = -numeratore + denominatore
+                        y(a, i) = -retroazione + ingresso
 
                 End Select
             Next
@@ -903,12 +903,12 @@ no_file:
 
     Public Function filter(ByVal N_samples As Long, ByVal x() As Single) As Single()
         ' Direct-form IIR recurrence. The output is y(i) = sum of Acoeff(k)*x(i-k) minus sum of
-        ' Bcoeff(k)*y(i-k). numeratore holds the feedback (y) terms and denominatore the input (x)
+        ' Bcoeff(k)*y(i-k). retroazione holds the feedback (y) terms and ingresso the input (x)
         ' terms. Bcoeff(0) is never read and is taken as 1. Coefficients up to index 10 are read,
         ' so unused orders must hold 0. Arithmetic is in Single.
         ReDim y(N_samples)
         Dim i As Long
-        Dim numeratore, denominatore As Single
+        Dim retroazione, ingresso As Single
 
         For i = 1 To N_samples
 
@@ -917,93 +917,93 @@ no_file:
             ' first sample.
             Select Case (i - 1)
                 Case 0
-                    numeratore = Bcoeff(1) * y(i - 1)
+                    retroazione = Bcoeff(1) * y(i - 1)
 
-                    denominatore = Acoeff(0) * x(i) + Acoeff(1) * x(i - 1)
+                    ingresso = Acoeff(0) * x(i) + Acoeff(1) * x(i - 1)
 
-                    y(i) = -numeratore + denominatore
+                    y(i) = -retroazione + ingresso
 
                 Case 1
 
-                    numeratore = Bcoeff(1) * y(i - 1) + Bcoeff(2) * y(i - 2)
+                    retroazione = Bcoeff(1) * y(i - 1) + Bcoeff(2) * y(i - 2)
 
-                    denominatore = Acoeff(0) * x(i) + Acoeff(1) * x(i - 1) + Acoeff(2) * x(i - 2)
+                    ingresso = Acoeff(0) * x(i) + Acoeff(1) * x(i - 1) + Acoeff(2) * x(i - 2)
 
-                    y(i) = -numeratore + denominatore
+                    y(i) = -retroazione + ingresso
                 Case 2
-                    numeratore = Bcoeff(1) * y(i - 1) + Bcoeff(2) * y(i - 2) + Bcoeff(3) * y(i - 3)
+                    retroazione = Bcoeff(1) * y(i - 1) + Bcoeff(2) * y(i - 2) + Bcoeff(3) * y(i - 3)
 
-                    denominatore = Acoeff(0) * x(i) + Acoeff(1) * x(i - 1) + Acoeff(2) * x(i - 2) _
+                    ingresso = Acoeff(0) * x(i) + Acoeff(1) * x(i - 1) + Acoeff(2) * x(i - 2) _
                                    + Acoeff(3) * x(i - 3)
 
-                    y(i) = -numeratore + denominatore
+                    y(i) = -retroazione + ingresso
 
                 Case 3
-                    numeratore = Bcoeff(1) * y(i - 1) + Bcoeff(2) * y(i - 2) + Bcoeff(3) * y(i - 3) + Bcoeff(4) * y(i - 4)
+                    retroazione = Bcoeff(1) * y(i - 1) + Bcoeff(2) * y(i - 2) + Bcoeff(3) * y(i - 3) + Bcoeff(4) * y(i - 4)
 
-                    denominatore = Acoeff(0) * x(i) + Acoeff(1) * x(i - 1) + Acoeff(2) * x(i - 2) _
+                    ingresso = Acoeff(0) * x(i) + Acoeff(1) * x(i - 1) + Acoeff(2) * x(i - 2) _
                                    + Acoeff(3) * x(i - 3) + Acoeff(4) * x(i - 4)
-                    y(i) = -numeratore + denominatore
+                    y(i) = -retroazione + ingresso
                 Case 4
-                    numeratore = Bcoeff(1) * y(i - 1) + Bcoeff(2) * y(i - 2) + Bcoeff(3) * y(i - 3) _
+                    retroazione = Bcoeff(1) * y(i - 1) + Bcoeff(2) * y(i - 2) + Bcoeff(3) * y(i - 3) _
                                  + Bcoeff(4) * y(i - 4) + Bcoeff(5) * y(i - 5)
 
-                    denominatore = Acoeff(0) * x(i) + Acoeff(1) * x(i - 1) + Acoeff(2) * x(i - 2) _
+                    ingresso = Acoeff(0) * x(i) + Acoeff(1) * x(i - 1) + Acoeff(2) * x(i - 2) _
                                    + Acoeff(3) * x(i - 3) + Acoeff(4) * x(i - 4) + Acoeff(5) * x(i - 5)
-                    y(i) = -numeratore + denominatore
+                    y(i) = -retroazione + ingresso
                 Case 5
-                    numeratore = Bcoeff(1) * y(i - 1) + Bcoeff(2) * y(i - 2) + Bcoeff(3) * y(i - 3) _
+                    retroazione = Bcoeff(1) * y(i - 1) + Bcoeff(2) * y(i - 2) + Bcoeff(3) * y(i - 3) _
                                  + Bcoeff(4) * y(i - 4) + Bcoeff(5) * y(i - 5) + Bcoeff(6) * y(i - 6)
 
-                    denominatore = Acoeff(0) * x(i) + Acoeff(1) * x(i - 1) + Acoeff(2) * x(i - 2) _
+                    ingresso = Acoeff(0) * x(i) + Acoeff(1) * x(i - 1) + Acoeff(2) * x(i - 2) _
                                    + Acoeff(3) * x(i - 3) + Acoeff(4) * x(i - 4) + Acoeff(5) * x(i - 5) + Acoeff(6) * x(i - 6)
-                    y(i) = -numeratore + denominatore
+                    y(i) = -retroazione + ingresso
 
                 Case 6
 
 
-                    numeratore = Bcoeff(1) * y(i - 1) + Bcoeff(2) * y(i - 2) + Bcoeff(3) * y(i - 3) + _
+                    retroazione = Bcoeff(1) * y(i - 1) + Bcoeff(2) * y(i - 2) + Bcoeff(3) * y(i - 3) + _
                                  Bcoeff(4) * y(i - 4) + Bcoeff(5) * y(i - 5) + Bcoeff(6) * y(i - 6) + Bcoeff(7) * y(i - 7)
 
-                    denominatore = Acoeff(0) * x(i) + Acoeff(1) * x(i - 1) + Acoeff(2) * x(i - 2) _
+                    ingresso = Acoeff(0) * x(i) + Acoeff(1) * x(i - 1) + Acoeff(2) * x(i - 2) _
                                    + Acoeff(3) * x(i - 3) + Acoeff(4) * x(i - 4) + Acoeff(5) * x(i - 5) + Acoeff(6) * x(i - 6) _
                                    + Acoeff(7) * x(i - 7)
-                    y(i) = -numeratore + denominatore
+                    y(i) = -retroazione + ingresso
                 Case 7
 
-                    numeratore = Bcoeff(1) * y(i - 1) + Bcoeff(2) * y(i - 2) + Bcoeff(3) * y(i - 3) + _
+                    retroazione = Bcoeff(1) * y(i - 1) + Bcoeff(2) * y(i - 2) + Bcoeff(3) * y(i - 3) + _
                         Bcoeff(4) * y(i - 4) + Bcoeff(5) * y(i - 5) + Bcoeff(6) * y(i - 6) + Bcoeff(7) * y(i - 7) + Bcoeff(8) * y(i - 8)
 
-                    denominatore = Acoeff(0) * x(i) + Acoeff(1) * x(i - 1) + Acoeff(2) * x(i - 2) _
+                    ingresso = Acoeff(0) * x(i) + Acoeff(1) * x(i - 1) + Acoeff(2) * x(i - 2) _
                                    + Acoeff(3) * x(i - 3) + Acoeff(4) * x(i - 4) + Acoeff(5) * x(i - 5) + Acoeff(6) * x(i - 6) _
                                    + Acoeff(7) * x(i - 7) + Acoeff(8) * x(i - 8)
 
-                    y(i) = -numeratore + denominatore
+                    y(i) = -retroazione + ingresso
 
                 Case 8
 
-                    numeratore = Bcoeff(1) * y(i - 1) + Bcoeff(2) * y(i - 2) + Bcoeff(3) * y(i - 3) + _
+                    retroazione = Bcoeff(1) * y(i - 1) + Bcoeff(2) * y(i - 2) + Bcoeff(3) * y(i - 3) + _
                         Bcoeff(4) * y(i - 4) + Bcoeff(5) * y(i - 5) + Bcoeff(6) * y(i - 6) + Bcoeff(7) * y(i - 7) + Bcoeff(8) * y(i - 8) _
                         + Bcoeff(9) * y(i - 9)
 
-                    denominatore = Acoeff(0) * x(i) + Acoeff(1) * x(i - 1) + Acoeff(2) * x(i - 2) _
+                    ingresso = Acoeff(0) * x(i) + Acoeff(1) * x(i - 1) + Acoeff(2) * x(i - 2) _
                                    + Acoeff(3) * x(i - 3) + Acoeff(4) * x(i - 4) + Acoeff(5) * x(i - 5) + Acoeff(6) * x(i - 6) _
                                    + Acoeff(7) * x(i - 7) + Acoeff(8) * x(i - 8) + Acoeff(9) * x(i - 9)
-                    y(i) = -numeratore + denominatore
+                    y(i) = -retroazione + ingresso
 
 
                 Case Else
 
-                    numeratore = Bcoeff(1) * y(i - 1) + Bcoeff(2) * y(i - 2) + Bcoeff(3) * y(i - 3) + _
+                    retroazione = Bcoeff(1) * y(i - 1) + Bcoeff(2) * y(i - 2) + Bcoeff(3) * y(i - 3) + _
                         Bcoeff(4) * y(i - 4) + Bcoeff(5) * y(i - 5) + Bcoeff(6) * y(i - 6) + Bcoeff(7) * y(i - 7) + Bcoeff(8) * y(i - 8) _
                         + Bcoeff(9) * y(i - 9) + Bcoeff(10) * y(i - 10)
 
-                    denominatore = Acoeff(0) * x(i) + Acoeff(1) * x(i - 1) + Acoeff(2) * x(i - 2) _
+                    ingresso = Acoeff(0) * x(i) + Acoeff(1) * x(i - 1) + Acoeff(2) * x(i - 2) _
                                    + Acoeff(3) * x(i - 3) + Acoeff(4) * x(i - 4) + Acoeff(5) * x(i - 5) + Acoeff(6) * x(i - 6) _
                                    + Acoeff(7) * x(i - 7) + Acoeff(8) * x(i - 8) + Acoeff(9) * x(i - 9) + Acoeff(10) * x(i - 10)
 
 
-                    y(i) = -numeratore + denominatore
+                    y(i) = -retroazione + ingresso
 
             End Select
         Next
@@ -1502,12 +1502,12 @@ no_file:
         Form_Spettro.Chart_HVSR.Visible = True
         Form_Spettro.Chart_centrale.ChartAreas(0).AxisX.Maximum = Fs / 2
 
-        Dim d(larghezza_settori_spettro), b(larghezza_settori_spettro), p(larghezza_settori_spettro) As Single
+        Dim ampiezza_x(larghezza_settori_spettro), ampiezza_y(larghezza_settori_spettro), ampiezza_z(larghezza_settori_spettro) As Single
         Dim Re_tot_x(larghezza_settori_spettro), Re_tot_y(larghezza_settori_spettro), Re_tot_z(larghezza_settori_spettro) As Single
         ' The first dimension is 220, so N_sub_pezzi must not exceed 221 sectors.
-        Dim spettro_tempy(22 * 10, larghezza_settori_spettro) As Single
+        Dim HV_settori(22 * 10, larghezza_settori_spettro) As Single
         Dim re_tot_HVSR(larghezza_settori_spettro) As Single
-        Dim vettore(larghezza_settori_spettro), ind_tempy_temp(larghezza_settori_spettro) As Single
+        Dim vettore(larghezza_settori_spettro), HV_settore(larghezza_settori_spettro) As Single
         '##########################################
         For j = 0 To N_sub_pezzi - 1
 
@@ -1518,8 +1518,8 @@ no_file:
             Next
 
             ' spettro_comp_xyz overwrites the module arrays Re and Im on every call. Each axis's
-            ' magnitudes must therefore be copied out (d, b, p) before the next axis is
-            ' transformed.
+            ' magnitudes must therefore be copied out (ampiezza_x, ampiezza_y, ampiezza_z) before
+            ' the next axis is transformed.
             Call spettro_comp_xyz(vettore, larghezza_settori_spettro)
 
             ' Only bins below a quarter of the sector length are kept. Bin i is at
@@ -1528,13 +1528,13 @@ no_file:
             ' spacing of 0.122 Hz and a limit of 125 Hz.
             For i = 0 To larghezza_settori_spettro / 4 - 1
 
-                d(i) = Math.Sqrt((Re(i) ^ 2 + Im(i) ^ 2))
+                ampiezza_x(i) = Math.Sqrt((Re(i) ^ 2 + Im(i) ^ 2))
             Next
 
 
             For i = 0 To larghezza_settori_spettro / 4 - 1
 
-                Re_tot_x(i) = Re_tot_x(i) + d(i)
+                Re_tot_x(i) = Re_tot_x(i) + ampiezza_x(i)
 
             Next
 
@@ -1546,13 +1546,13 @@ no_file:
 
 
             For i = 0 To larghezza_settori_spettro / 4 - 1
-                b(i) = Math.Sqrt((Re(i) ^ 2 + Im(i) ^ 2))
+                ampiezza_y(i) = Math.Sqrt((Re(i) ^ 2 + Im(i) ^ 2))
             Next
 
 
             For i = 0 To larghezza_settori_spettro / 4 - 1
 
-                Re_tot_y(i) = Re_tot_y(i) + b(i)
+                Re_tot_y(i) = Re_tot_y(i) + ampiezza_y(i)
             Next
 
 
@@ -1565,11 +1565,11 @@ no_file:
 
             For i = 0 To larghezza_settori_spettro / 4 - 1
 
-                p(i) = Math.Sqrt((Re(i) ^ 2 + Im(i) ^ 2))
+                ampiezza_z(i) = Math.Sqrt((Re(i) ^ 2 + Im(i) ^ 2))
             Next
             For i = 0 To larghezza_settori_spettro / 4 - 1
 
-                Re_tot_z(i) = Re_tot_z(i) + p(i)
+                Re_tot_z(i) = Re_tot_z(i) + ampiezza_z(i)
 
             Next
 
@@ -1580,7 +1580,7 @@ no_file:
                 ' Horizontal amplitude is the quadratic mean of the two horizontal axes. Example:
                 ' |X| = 3 and |Y| = 4 give H = sqrt(12.5) = 3.54. With |Z| = 2 this gives H/V =
                 ' 1.77.
-                vettore(i) = Math.Sqrt(((d(i) ^ 2 + b(i) ^ 2)) / 2)
+                vettore(i) = Math.Sqrt(((ampiezza_x(i) ^ 2 + ampiezza_y(i) ^ 2)) / 2)
 
             Next
 
@@ -1588,16 +1588,16 @@ no_file:
 
                 ' Division is in Single, so a zero vertical bin yields Infinity or NaN instead of
                 ' raising an error.
-                vettore(i) = vettore(i) / p(i)
+                vettore(i) = vettore(i) / ampiezza_z(i)
 
             Next
 
 
-            ind_tempy_temp = smoothing(larghezza_settori_spettro / 4, vettore)
+            HV_settore = smoothing(larghezza_settori_spettro / 4, vettore)
 
             For i = 0 To larghezza_settori_spettro / 4 - 1
 
-                spettro_tempy(j, i) = ind_tempy_temp(i)
+                HV_settori(j, i) = HV_settore(i)
 
             Next
 
@@ -1663,7 +1663,7 @@ no_file:
         For j = 0 To N_sub_pezzi - 1
             For i = 0 To larghezza_settori_spettro / 4
 
-                re_tot_HVSR(i) = re_tot_HVSR(i) + spettro_tempy(j, i)
+                re_tot_HVSR(i) = re_tot_HVSR(i) + HV_settori(j, i)
 
             Next
 
