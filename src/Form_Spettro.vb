@@ -80,7 +80,7 @@ Public Class Form_Spettro
     Private Sub Button_evaluate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_evaluate.Click
         '---------------------------------
         Dim i As Long
-        Dim Re_max, Re_min As Single
+        Dim X_s_max, X_s_min As Single
 
         Me.Cursor = Cursors.Hand
 
@@ -166,31 +166,31 @@ Public Class Form_Spettro
                 X_s(i) = Math.Sqrt((Re(i) ^ 2) + (Im(i) ^ 2))
             Next
 
-            Re_max = 0
-            Re_min = 0
+            X_s_max = 0
+            X_s_min = 0
 
 
-            ' Magnitudes are never negative and Re_min starts at 0, so Re_min stays 0. The scale
-            ' is then AxisY.Maximum / Re_max. For example, a peak of 250 gives graph_ampl = 0.4,
+            ' Magnitudes are never negative and X_s_min starts at 0, so X_s_min stays 0. The scale
+            ' is then AxisY.Maximum / X_s_max. For example, a peak of 250 gives graph_ampl = 0.4,
             ' which plots the peak at 100.
             For i = 1 To ((N_samples / 2) - 1)
 
-                If (X_s(i) > Re_max) Then
-                    Re_max = X_s(i)
+                If (X_s(i) > X_s_max) Then
+                    X_s_max = X_s(i)
                 End If
 
-                If (X_s(i) < Re_min) Then
-                    Re_min = X_s(i)
+                If (X_s(i) < X_s_min) Then
+                    X_s_min = X_s(i)
                 End If
             Next
 
             ' Equal values happen only when every magnitude in the range is zero. Using 1 here
             ' avoids dividing by zero.
-            If (Re_max = Re_min) Then
+            If (X_s_max = X_s_min) Then
                 graph_ampl = 1
 
             Else
-                graph_ampl = Chart_centrale.ChartAreas(0).AxisY.Maximum / (Re_max - Re_min)
+                graph_ampl = Chart_centrale.ChartAreas(0).AxisY.Maximum / (X_s_max - X_s_min)
             End If
 
             For i = 1 To (N_samples / 2 - 1)
@@ -327,7 +327,7 @@ Public Class Form_Spettro
     Private Sub Button_old_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_old.Click
         '---------------------------------------------------------------------------
         Dim i As Integer
-        Dim Re_max, Re_min As Single
+        Dim X_s_max, X_s_min As Single
         ''---------------------------------------
         If (N_samples > 16384) Then N_samples = 16384  '-- limitare i campioni
 
@@ -359,25 +359,25 @@ Public Class Form_Spettro
 
             Call calcola_spettro_old(traccia_spettro, N_samples)
 
-            Re_max = 0
-            Re_min = 0
+            X_s_max = 0
+            X_s_min = 0
 
 
             For i = 1 To (N_samples / 2)
 
-                If (X_s(i) > Re_max) Then
-                    Re_max = X_s(i)
+                If (X_s(i) > X_s_max) Then
+                    X_s_max = X_s(i)
                 End If
 
-                If (X_s(i) < Re_min) Then
-                    Re_min = X_s(i)
+                If (X_s(i) < X_s_min) Then
+                    X_s_min = X_s(i)
                 End If
             Next
 
-            If (Re_max = Re_min) Then
+            If (X_s_max = X_s_min) Then
                 graph_ampl = 1
             Else
-                graph_ampl = Chart_centrale.ChartAreas(0).AxisY.Maximum / (Re_max - Re_min)
+                graph_ampl = Chart_centrale.ChartAreas(0).AxisY.Maximum / (X_s_max - X_s_min)
             End If
 
             For i = 1 To (N_samples / 2)
