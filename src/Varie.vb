@@ -1254,20 +1254,20 @@ no_file:
         Form_base.Chart_time_z.ChartAreas(0).AxisY.MajorTickMark.LineColor = Color.White
 
         ' ±10000 is the full 20000 span that automatic gain maps a trace onto.
-        Form_base.Chart_time_z.ChartAreas(0).AxisY.Maximum = 100 * 100
-        Form_base.Chart_time_z.ChartAreas(0).AxisY.Minimum = -100 * 100
+        Form_base.Chart_time_z.ChartAreas(0).AxisY.Maximum = 10000
+        Form_base.Chart_time_z.ChartAreas(0).AxisY.Minimum = -10000
 
         Form_base.Chart_time_x.ChartAreas(0).AxisY.LabelStyle.ForeColor = Color.Black
         Form_base.Chart_time_x.ChartAreas(0).AxisY.MajorTickMark.LineColor = Color.White
 
-        Form_base.Chart_time_x.ChartAreas(0).AxisY.Maximum = 100 * 100
-        Form_base.Chart_time_x.ChartAreas(0).AxisY.Minimum = -100 * 100
+        Form_base.Chart_time_x.ChartAreas(0).AxisY.Maximum = 10000
+        Form_base.Chart_time_x.ChartAreas(0).AxisY.Minimum = -10000
 
         Form_base.Chart_time_y.ChartAreas(0).AxisY.LabelStyle.ForeColor = Color.Black
         Form_base.Chart_time_y.ChartAreas(0).AxisY.MajorTickMark.LineColor = Color.White
 
-        Form_base.Chart_time_y.ChartAreas(0).AxisY.Maximum = 100 * 100
-        Form_base.Chart_time_y.ChartAreas(0).AxisY.Minimum = -100 * 100
+        Form_base.Chart_time_y.ChartAreas(0).AxisY.Maximum = 10000
+        Form_base.Chart_time_y.ChartAreas(0).AxisY.Minimum = -10000
         '###################################################
 
         Form_base.Chart_time_z.ChartAreas(0).AxisX.Maximum = N_samples
@@ -1505,7 +1505,7 @@ no_file:
         Dim ampiezza_x(larghezza_settori_spettro), ampiezza_y(larghezza_settori_spettro), ampiezza_z(larghezza_settori_spettro) As Single
         Dim Re_tot_x(larghezza_settori_spettro), Re_tot_y(larghezza_settori_spettro), Re_tot_z(larghezza_settori_spettro) As Single
         ' The first dimension is 220, so N_sub_pezzi must not exceed 221 sectors.
-        Dim HV_settori(22 * 10, larghezza_settori_spettro) As Single
+        Dim HV_settori(220, larghezza_settori_spettro) As Single
         Dim re_tot_HVSR(larghezza_settori_spettro) As Single
         Dim vettore(larghezza_settori_spettro), HV_settore(larghezza_settori_spettro) As Single
         '##########################################
